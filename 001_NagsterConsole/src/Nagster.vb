@@ -63,11 +63,11 @@ Public Class Nagster
             End If
 
             If myXMLNotifications.LoadXMLSettings(XMLFile) Then
-                ' LastIndexOf is 0-based and Mid is 1-based, so the result keeps the backslash.
-                ' For "C:\d\x.XML", LastIndexOf gives 4 and Mid(…, 5) gives "\x.XML". A name with
-                ' no backslash gives Mid a start of 0, which throws, so the Catch below returns
-                ' False.
-                XMLFileNotExtender = Mid(XMLFile, XMLFile.LastIndexOf("\") + 1)
+                ' LastIndexOfAny is 0-based and Mid is 1-based, so the result keeps the last
+                ' backslash or slash. For "C:\d\x.XML", LastIndexOfAny gives 4 and Mid(…, 5) gives
+                ' "\x.XML"; "/d/x.XML" gives "/x.XML". A name with no separator gives Mid a start
+                ' of 0, which throws, so the Catch below returns False.
+                XMLFileNotExtender = Mid(XMLFile, XMLFile.LastIndexOfAny({"\"c, "/"c}) + 1)
                 myXMLNotifications.ReadExecTimes(m_DataPath + XMLFileNotExtender + "-ExecTimes.xml")
                 If debug Then
                     ' EMAILOVERRIDE only takes effect here because test mode is read from the XML

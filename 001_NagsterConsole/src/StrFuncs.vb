@@ -241,6 +241,18 @@ Module StrFuncs
         Exit Function
     End Function
     '======================================================================='
+    Function DigestStrToHexStr(ByVal StrIn As String) As String
+        ' The MD5 digest (16 bytes) of the string taken one byte per character, as 32 uppercase
+        ' hex digits, the form BinStrToHexStr gives.
+        Dim Index As Integer
+        Dim Bytes(Len(StrIn) - 1) As Byte
+
+        For Index = 1 To Len(StrIn)
+            Bytes(Index - 1) = Asc(Mid(StrIn, Index, 1)) And &HFF
+        Next Index
+        DigestStrToHexStr = BitConverter.ToString(System.Security.Cryptography.MD5.Create().ComputeHash(Bytes)).Replace("-", "")
+    End Function
+    '======================================================================='
     Function BinStrToHexStr(ByVal StrIn As String) As String
         ' Each character becomes two uppercase hex digits, padded with a leading zero, so Chr(10)
         ' gives "0A". HexStrToBinStr reverses this.
