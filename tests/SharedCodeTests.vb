@@ -43,7 +43,7 @@ Public Class SharedCodeTests
         Assert.Equal(New Integer() {0, 255, 10, 127, 128}, binary.Select(Function(c) Asc(c)))
         Assert.Equal("00FF0A7F80", StrFuncs.BinStrToHexStr(binary))
         Assert.Equal("0001", StrFuncs.Base32Enc(Chr(0) & Chr(1)))
-        Assert.Equal("Z0", StrFuncs.Base32Enc(Chr(255)).Substring(0, 2))
+        Assert.Equal("7Z", StrFuncs.Base32Enc(Chr(255)))
         Assert.Equal(binary, StrFuncs.Base32Dec(StrFuncs.Base32Enc(binary)))
         Assert.Equal("ABCDEF", StrFuncs.RemoveDashes("AB-CD-EF"))
     End Sub
