@@ -118,8 +118,8 @@ Public Class Nagster
             KeyCode = m_LicenseStreamReader.ReadLine
             If IsKeyValid(KeyCode, keylicensee, KeyPermit) Then
                 Result = True
+                m_Licencee = keylicensee
             End If
-            m_Licencee = keylicensee
         End If
 
         Return Result
@@ -194,7 +194,7 @@ Public Class Nagster
                 If CounterofProcessedNotifications > 0 Then
                     Log.WriteToLog(2, "Processed " & CounterofProcessedNotifications & " notifications at " & CurrentTime & ".")
                     Console.WriteLine("Wait one minute to allow for review.")
-                    If m_HTMLMode Then Process.Start(HTMLOutputFile)
+                    If m_HTMLMode Then OpenWithShell(HTMLOutputFile)
 
                     ' Command-line mode is one-shot. It waits a minute, then ends the whole
                     ' process without returning to the timer.
@@ -235,7 +235,7 @@ Public Class Nagster
         Next
         If counterofprocessednotificaitons > 0 Then
             Log.WriteToLog(2, "Processed " & counterofprocessednotificaitons & " notifications at " & CurrentTime & ".")
-            If m_HTMLMode Then Process.Start(HTMLOutputFile)
+            If m_HTMLMode Then OpenWithShell(HTMLOutputFile)
         End If
         ' An evaluation run ends the process after one scheduled check, whether or not anything
         ' was sent.
@@ -433,12 +433,12 @@ Public Class Nagster
                 'This loop statement will actually create an unused file.
                 myFileStream = File.Create(pHTMLFile & i & ".htm")
                 myFileStream.Close()
-            End If
-            'Open the file then exit the loop.
-            If OpenIt(pHTMLFile & i & ".htm") Then
-                pHTMLFile = pHTMLFile & i & ".htm"
+                'Open the file then exit the loop.
+                If OpenIt(pHTMLFile & i & ".htm") Then
+                    pHTMLFile = pHTMLFile & i & ".htm"
 
-                Exit For
+                    Exit For
+                End If
             End If
         Next
         m_StreamWriterForHTML.AutoFlush = True

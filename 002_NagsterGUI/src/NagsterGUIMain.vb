@@ -418,7 +418,7 @@ Public Class NagsterGUIMain
 
         lPath = m_AppPath + "\Nagster.pdf "
 
-        System.Diagnostics.Process.Start(lPath)
+        OpenWithShell(lPath)
     End Sub
 
     Private Sub NagsterGUIHelpToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NagsterGUIHelpToolStripMenuItem.Click
@@ -426,7 +426,7 @@ Public Class NagsterGUIMain
 
         lPath = m_AppPath + "\Nagster GUI.pdf "
 
-        System.Diagnostics.Process.Start(lPath)
+        OpenWithShell(lPath)
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEmailConfig.Click
@@ -483,13 +483,13 @@ Public Class NagsterGUIMain
     Private Sub EmailNagsterToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EmailNagsterToolStripMenuItem.Click
         Dim lstrEmailto As String
         lstrEmailto = "mailto:helpdesk@mail.example?subject=Nagster Support"
-        System.Diagnostics.Process.Start(lstrEmailto)
+        OpenWithShell(lstrEmailto)
     End Sub
 
     Private Sub NagsterLicensingToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NagsterLicensingToolStripMenuItem.Click
         Dim lstrEmailto As String
         lstrEmailto = "mailto:helpdesk@mail.example?subject=Nagster License"
-        System.Diagnostics.Process.Start(lstrEmailto)
+        OpenWithShell(lstrEmailto)
     End Sub
 
 
