@@ -225,7 +225,7 @@ Public Class NagsterGUIMain
         Else
             ' If the file fails to load, it opens in Notepad for inspection. The current file, the
             ' settings and both lists are left as they were.
-            System.Diagnostics.Process.Start("notepad", pFile)
+            System.Diagnostics.Process.Start("notepad", """" & pFile & """")
         End If
     End Sub
 
@@ -494,7 +494,7 @@ Public Class NagsterGUIMain
 
 
     Private Sub btnOpenLog_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOpenLog.Click
-        System.Diagnostics.Process.Start("notepad", m_DataPath + "\Nagster.log")
+        System.Diagnostics.Process.Start("notepad", """" & m_DataPath + "\Nagster.log" & """")
     End Sub
 
     Private Sub AboutToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AboutToolStripMenuItem.Click
