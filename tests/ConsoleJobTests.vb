@@ -49,7 +49,7 @@ Public Class ConsoleJobTests
         Assert.Equal({"a@localhost", "b@localhost", "a@localhost"}, Text.RegularExpressions.Regex.Matches(html, "<p>To: (.*?)</p>").Cast(Of Text.RegularExpressions.Match).Select(Function(m) m.Groups(1).Value))
         Assert.Contains("<p>cc: cc@localhost</p>", html)
         Assert.Contains("<TD>N</TD></TR><TD>1</TD></TR><TD>2</TD></TR></table>Sig", html)
-        Assert.Contains("opened " & file & "1.htm", IO.File.ReadAllText(Environment.GetEnvironmentVariable("NAGSTER_OPEN_LOG")))
+        Assert.Contains("opened " & file & "1.htm", IO.File.ReadAllText(OpenLog))
         Assert.Empty(Mails(subject))
         Assert.False(IO.File.Exists(Path.Combine(home, "Nagster", "test.XML-ExecTimes.xml")))
 

@@ -99,10 +99,12 @@ Public Module GuiRuns
 
     Private Function Field(ByVal target As Object, ByVal name As String) As Object
         Dim type As Type = target.GetType()
-        Do While type.GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance) Is Nothing
+        Dim found As FieldInfo = type.GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance)
+        Do While found Is Nothing
             type = type.BaseType
+            found = type.GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance)
         Loop
-        Return type.GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(target)
+        Return found.GetValue(target)
     End Function
 
     ''' <summary>Starts the main window as the program does: the License dialog first, then the last file (none: the samples).</summary>
@@ -118,10 +120,6 @@ Public Module GuiRuns
     ''' <summary>A notifications file over the sample database, in a folder of its own.</summary>
     Public Function GuiFile(ByVal ParamArray notifications() As NagsterConsole.XMLNotifications.StructNotification) As String
         Return NotificationsFile(TestFolder(), False, notifications)
-    End Function
-
-    Public Function OpenedLog() As String
-        Return File.ReadAllText(Environment.GetEnvironmentVariable("NAGSTER_OPEN_LOG"))
     End Function
 
     ''' <summary>Waits up to 30 s for a file that another process writes to hold the text.</summary>

@@ -4,6 +4,8 @@
 ''' </summary>
 Public Module TestHelpers
     Public ReadOnly BinFolder As String = Path.GetDirectoryName(GetType(TestHelpers).Assembly.Location)
+    ''' <summary>Where the notepad and xdg-open stand-ins note what they opened (set by tests/run.sh).</summary>
+    Public ReadOnly OpenLog As String = Environment.GetEnvironmentVariable("NAGSTER_OPEN_LOG")
 
     Public Function TestFolder() As String
         Dim folder As String = Path.Combine(Path.GetTempPath(), "nagster-test-" & Guid.NewGuid().ToString("N"))
