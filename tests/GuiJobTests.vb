@@ -53,11 +53,14 @@ Public Class GuiJobTests
                         Assert.Equal(3, main.MyXMLNotifications.Notifications.Length)
 
                         Dim broken As String = Path.Combine(TestFolder(), "broken.XML")
-                        IO.File.WriteAllText(broken, "<NagsterNotifications><NotificationName>")
+                        IO.File.WriteAllText(broken, "<NagsterNotifications><ODBCdb>x</ODBCdb><NotificationName>Broken</NotificationName>")
                         main.LoadNotifications(broken)
                         Assert.Contains("notepad: " & broken, WaitForText(OpenLog, broken))
                         Assert.Equal(2, main.lvNotifications.Items.Count)
                         Assert.Equal("Current File: " & file, main.lblCurrentFileName.Text)
+                        ' The data behind the lists is still the chosen file's.
+                        Assert.Equal({"A", "B", "C"}, main.MyXMLNotifications.Notifications.Select(Function(n) n.Name))
+                        Assert.Equal(SampleODBC, main.MyXMLNotifications.ODBCconnectionString(0))
                         main.Close()
 
                         ' At the next start the last file opened comes back.

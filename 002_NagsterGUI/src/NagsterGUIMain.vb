@@ -223,8 +223,9 @@ Public Class NagsterGUIMain
             lblSelectedNotifications.Text = ""
 
         Else
-            ' If the file fails to load, it opens in Notepad for inspection. The current file, the
-            ' settings and both lists are left as they were.
+            ' If the file fails to load, the current file is loaded again, so the data behind the
+            ' unchanged lists is its own, and the failed file opens in Notepad for inspection.
+            If m_CurrentFile <> "" Then MyXMLNotifications.LoadXMLSettings(m_CurrentFile)
             System.Diagnostics.Process.Start("notepad", """" & pFile & """")
         End If
     End Sub
@@ -281,7 +282,7 @@ Public Class NagsterGUIMain
         Dim openFileDialog1 As New OpenFileDialog()
 
         openFileDialog1.InitialDirectory = m_DataPath
-        openFileDialog1.Filter = "xml files (*.xml)|*.xml"
+        openFileDialog1.Filter = "xml files (*.xml)|*.xml;*.XML"
         openFileDialog1.FilterIndex = 2
         openFileDialog1.RestoreDirectory = True
 
@@ -440,7 +441,7 @@ Public Class NagsterGUIMain
         Dim openFileDialog1 As New SaveFileDialog()
 
         openFileDialog1.InitialDirectory = m_DataPath
-        openFileDialog1.Filter = "xml files (*.xml)|*.xml"
+        openFileDialog1.Filter = "xml files (*.xml)|*.xml;*.XML"
         openFileDialog1.FilterIndex = 2
         openFileDialog1.RestoreDirectory = True
 
@@ -507,7 +508,7 @@ Public Class NagsterGUIMain
         Dim openFileDialog1 As New SaveFileDialog()
 
         openFileDialog1.InitialDirectory = m_DataPath
-        openFileDialog1.Filter = "xml files (*.xml)|*.xml"
+        openFileDialog1.Filter = "xml files (*.xml)|*.xml;*.XML"
         openFileDialog1.FilterIndex = 2
         openFileDialog1.RestoreDirectory = True
 
