@@ -36,13 +36,13 @@ Public Class ConsoleRuleTests
     End Sub
 
     <Fact>
-    Public Sub SetupNeedsAPathSeparatorInTheFileName()
+    Public Sub SetupTakesABareFileNameOrAFullPath()
         Dim folder As String = TestFolder()
         Dim file As String = NotificationsFile(folder, False, Notification("n", "SELECT 1", True))
         Dim before As String = Directory.GetCurrentDirectory()
         Directory.SetCurrentDirectory(folder)
         Try
-            Assert.False(New Nagster().setup("Console", {Path.GetFileName(file)}))
+            Assert.True(New Nagster().setup("Console", {Path.GetFileName(file)}))
         Finally
             Directory.SetCurrentDirectory(before)
         End Try
@@ -80,6 +80,8 @@ Public Class ConsoleRuleTests
 
         Dim read As New XMLNotifications
         read.ReadExecTimes(file)
+        ' Reading the mail settings afterwards leaves the run times in place.
+        read.ReadEmailConfig()
         Assert.Equal("12/03/2026 08:00:00", read.GetExecTime("A"))
         Assert.Equal("12/02/2026 08:00:00", read.GetExecTime("B"))
         Assert.Equal("01/02/2000 01:00:00", read.GetExecTime("a"))

@@ -138,19 +138,24 @@ Public Class GuiJobTests
                         Assert.Equal(2, main.lvNotifications.Items.Count)
                         Assert.Contains("<NotificationName>Second</NotificationName>", IO.File.ReadAllText(file))
 
-                        ' Closing with unsaved changes: Cancel stays, Yes saves.
-                        Dim stayed As Boolean
+                        ' Closing with unsaved changes: Yes with no name stays, Cancel stays, Yes saves.
+                        Dim stayedUnsaved, stayed As Boolean
                         main.lvNotifications.Items(1).Selected = True
                         answers = New DialogAnswers(
                             Sub(f)
+                                CType(f, frmNotificationEdit).txtName.Text = ""
+                                f.Close()
+                                stayedUnsaved = f.Visible
                                 CType(f, frmNotificationEdit).txtName.Text = "Second edited"
                                 f.Close()
                                 stayed = f.Visible
                                 f.Close()
                             End Sub,
-                            Press(DialogResult.Cancel), Press(DialogResult.Yes))
+                            Press(DialogResult.Yes), Press(DialogResult.OK), Press(DialogResult.Cancel), Press(DialogResult.Yes))
                         main.btnEditNotification.PerformClick()
                         answers.Check()
+                        Assert.Equal("You must name your notification.", answers.Texts(2))
+                        Assert.True(stayedUnsaved)
                         Assert.True(stayed)
                         Assert.Contains("<NotificationName>Second edited</NotificationName>", IO.File.ReadAllText(file))
 
@@ -323,6 +328,7 @@ Public Class GuiJobTests
                         Assert.Equal(1, main.lvODBC.Items.Count)
                         main.SaveAsToolStripMenuItem.PerformClick()
                         answers.Check()
+                        Assert.Equal("Current File: " & copy, main.lblCurrentFileName.Text)
                         For Each written As String In {created, copy}
                             Dim read As New NagsterConsole.XMLNotifications
                             Assert.True(read.LoadXMLSettings(written))

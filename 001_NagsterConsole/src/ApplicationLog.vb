@@ -118,8 +118,11 @@ Public Class ApplicationLog
     Public Sub WriteToLog(ByVal lsMessageToWrite As String)
         OpenFile(m_LogFile)
         Dim lcProcess As Process = Process.GetCurrentProcess()
-        m_StreamWriter.WriteLine(Now.ToString & " ID:" & lcProcess.Id & ": " & lsMessageToWrite)
-        m_StreamWriter.Close()
+        Try
+            m_StreamWriter.WriteLine(Now.ToString & " ID:" & lcProcess.Id & ": " & lsMessageToWrite)
+        Finally
+            m_StreamWriter.Close()
+        End Try
     End Sub
 
 End Class

@@ -52,7 +52,12 @@ Public Class MailHelper
         smtp.Credentials = SMTPUserInfo
 
         ' Sending is synchronous, and failures throw to the caller.
-        smtp.Send(Message)
+        Try
+            smtp.Send(Message)
+        Finally
+            smtp.Dispose()
+            Message.Dispose()
+        End Try
 
     End Sub
 

@@ -63,11 +63,11 @@ Public Class Nagster
             End If
 
             If myXMLNotifications.LoadXMLSettings(XMLFile) Then
-                ' LastIndexOfAny is 0-based and Mid is 1-based, so the result keeps the last
-                ' backslash or slash. For "C:\d\x.XML", LastIndexOfAny gives 4 and Mid(…, 5) gives
-                ' "\x.XML"; "/d/x.XML" gives "/x.XML". A name with no separator gives Mid a start
-                ' of 0, which throws, so the Catch below returns False.
-                XMLFileNotExtender = Mid(XMLFile, XMLFile.LastIndexOfAny({"\"c, "/"c}) + 1)
+                ' LastIndexOfAny is 0-based and Mid is 1-based, and the "\" put in front shifts the
+                ' name by one, so the result keeps the last backslash or slash. For "C:\d\x.XML",
+                ' LastIndexOfAny gives 4 and Mid(…, 6) gives "\x.XML"; "/d/x.XML" gives "/x.XML". A
+                ' name with no separator gives -1 and Mid(…, 1), so "x.XML" gives "\x.XML".
+                XMLFileNotExtender = Mid("\" & XMLFile, XMLFile.LastIndexOfAny({"\"c, "/"c}) + 2)
                 myXMLNotifications.ReadExecTimes(m_DataPath + XMLFileNotExtender + "-ExecTimes.xml")
                 If debug Then
                     ' EMAILOVERRIDE only takes effect here because test mode is read from the XML
@@ -179,7 +179,7 @@ Public Class Nagster
                         CounterofProcessedNotifications += 1
                         'This means that the command line paramater is all numbers
                         CommandLineNotification = CInt(paramater)
-                        If CommandLineNotification <= UBound(myXMLNotifications.Notifications) + 1 Then
+                        If CommandLineNotification >= 1 And CommandLineNotification <= UBound(myXMLNotifications.Notifications) + 1 Then
                             ExecuteNotification(myXMLNotifications.Notifications(CommandLineNotification - 1))
                         Else
                             Log.WriteToLog(2, "The Notification number specificed is invalid.")
@@ -324,7 +324,9 @@ Public Class Nagster
         End Try
 
         ' This runs even when the query throws, because the Catch above swallows the exception.
-        DB.Destroy()
+        ' DB is Nothing when creating it threw, e.g. for an ODBCDBNum with no connection string.
+        If DB IsNot Nothing Then DB.Destroy()
+        DB = Nothing
     End Sub
 
     Public Sub FinishThisEmail(ByRef peMailTo As String, ByRef pEmailCC As String, ByRef pSubject As String, ByRef pSignature As String, ByRef pFrom As String, ByRef pBody As String, ByRef myreader As Data.Odbc.OdbcDataReader)

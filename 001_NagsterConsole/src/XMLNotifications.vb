@@ -294,21 +294,23 @@ Public Class XMLNotifications
         If File.Exists(ExecTimesFile) Then
 
             fs = New FileStream(ExecTimesFile, FileMode.Open, FileAccess.Read)
-            xmlDoc.Load(fs)
+            Try
+                xmlDoc.Load(fs)
 
-            xmlnode = xmlDoc.GetElementsByTagName("Notification")
+                xmlnode = xmlDoc.GetElementsByTagName("Notification")
 
-            ' With no Notification elements this makes an empty array whose UBound is -1, so
-            ' lookups find nothing.
-            ReDim ExecuteTimes(xmlnode.Count - 1)
-            For i = 0 To xmlnode.Count - 1
-                xmlnode(i).ChildNodes.Item(0).InnerText.Trim()
-                ExecuteTimes(i).Name = xmlnode(i).ChildNodes.Item(0).InnerText.Trim()
-                ExecuteTimes(i).LastExectuteTime = xmlnode(i).ChildNodes.Item(1).InnerText.Trim()
-            Next
-
-            fs.Close()
-            fs.Dispose()
+                ' With no Notification elements this makes an empty array whose UBound is -1, so
+                ' lookups find nothing.
+                ReDim ExecuteTimes(xmlnode.Count - 1)
+                For i = 0 To xmlnode.Count - 1
+                    xmlnode(i).ChildNodes.Item(0).InnerText.Trim()
+                    ExecuteTimes(i).Name = xmlnode(i).ChildNodes.Item(0).InnerText.Trim()
+                    ExecuteTimes(i).LastExectuteTime = xmlnode(i).ChildNodes.Item(1).InnerText.Trim()
+                Next
+            Finally
+                fs.Close()
+                fs.Dispose()
+            End Try
         Else
             ' A missing file leaves one unnamed slot. UpdateExecTimes appends after it, and that
             ' slot is written out too.
@@ -418,26 +420,26 @@ Public Class XMLNotifications
         If File.Exists(m_DataPath & "\" & "NagsterEmailConfig.xml") Then
 
             fs = New FileStream(m_DataPath & "\" & "NagsterEmailConfig.xml", FileMode.Open, FileAccess.Read)
-            xmlDoc.Load(fs)
+            Try
+                xmlDoc.Load(fs)
 
-            xmlnode = xmlDoc.GetElementsByTagName("EmailConfig")
+                xmlnode = xmlDoc.GetElementsByTagName("EmailConfig")
 
-            ReDim ExecuteTimes(xmlnode.Count - 1)
-
-            xmlnode(0).ChildNodes.Item(0).InnerText.Trim()
-            m_EmailConfig.SMTPServer = xmlnode(0).ChildNodes.Item(0).InnerText.Trim()
-            m_EmailConfig.UseSSL = CBool(xmlnode(0).ChildNodes.Item(1).InnerText.Trim())
-            m_EmailConfig.Port = CInt(xmlnode(0).ChildNodes.Item(2).InnerText.Trim())
-            m_EmailConfig.UserID = xmlnode(0).ChildNodes.Item(3).InnerText.Trim()
-            m_EmailConfig.Password = xmlnode(0).ChildNodes.Item(4).InnerText.Trim()
-            ' BCC is optional, so files with only five children still load, and BCC then keeps its
-            ' previous value.
-            If xmlnode(0).ChildNodes.Count > 5 Then
-                m_EmailConfig.BCC = xmlnode(0).ChildNodes.Item(5).InnerText.Trim()
-            End If
-
-            fs.Close()
-            fs.Dispose()
+                xmlnode(0).ChildNodes.Item(0).InnerText.Trim()
+                m_EmailConfig.SMTPServer = xmlnode(0).ChildNodes.Item(0).InnerText.Trim()
+                m_EmailConfig.UseSSL = CBool(xmlnode(0).ChildNodes.Item(1).InnerText.Trim())
+                m_EmailConfig.Port = CInt(xmlnode(0).ChildNodes.Item(2).InnerText.Trim())
+                m_EmailConfig.UserID = xmlnode(0).ChildNodes.Item(3).InnerText.Trim()
+                m_EmailConfig.Password = xmlnode(0).ChildNodes.Item(4).InnerText.Trim()
+                ' BCC is optional, so files with only five children still load, and BCC then keeps its
+                ' previous value.
+                If xmlnode(0).ChildNodes.Count > 5 Then
+                    m_EmailConfig.BCC = xmlnode(0).ChildNodes.Item(5).InnerText.Trim()
+                End If
+            Finally
+                fs.Close()
+                fs.Dispose()
+            End Try
         End If
     End Sub
 End Class

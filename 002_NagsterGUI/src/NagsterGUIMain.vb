@@ -305,7 +305,7 @@ Public Class NagsterGUIMain
     End Sub
 
     Private Sub ExitToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExitToolStripMenuItem.Click
-        End
+        Me.Close()
     End Sub
 
     Private Sub btnAddNotification_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAddNotification.Click
@@ -451,7 +451,7 @@ Public Class NagsterGUIMain
                 lFileNameWithPath = openFileDialog1.FileName
 
                 Call MyXMLNotifications.WriteNotifications(lFileNameWithPath)
-                Call LoadNotifications(m_CurrentFile)
+                Call LoadNotifications(lFileNameWithPath)
 
             Catch Ex As Exception
                 MessageBox.Show("Cannot read file from disk. Original error: " & Ex.Message)

@@ -95,7 +95,8 @@ Public Class frmNotificationEdit
     If (m_DataDirty) Then
       result = MessageBox.Show("You have changed the notification.  Would you like to Save?", "Save Changes", MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question)
       If result = Windows.Forms.DialogResult.Yes Then
-        SaveNotification()
+        ' A failed validation keeps the form open with the edits.
+        e.Cancel = Not SaveNotification()
       ElseIf result = Windows.Forms.DialogResult.No Then
         ' No leaves Cancel False so the form closes. Cancel keeps it open.
         e.Cancel = False
@@ -120,7 +121,7 @@ Public Class frmNotificationEdit
     Dim testCommand As String
     Const SW_NORMAL = 1
 
-    testCommand = NagsterGUIMain.m_AppPath & "\NAGSTER.EXE """ & NagsterGUIMain.m_CurrentFile & """ HTML " & lblNotificationNumber.Text
+    testCommand = NagsterGUIMain.m_AppPath & "\NAGSTER.EXE """ & NagsterGUIMain.m_CurrentFile & """ HTML " & NotificationNum
 
     Dim SReturnVal As Long
     ' With Wait set to False, the test process starts and this handler returns at once.
@@ -140,7 +141,7 @@ Public Class frmNotificationEdit
     Dim testCommand As String
     Const SW_NORMAL = 1
 
-    testCommand = NagsterGUIMain.m_AppPath & "\Nagster.EXE """ & NagsterGUIMain.m_CurrentFile & """ EMAILOVERRIDE " & txtEmailOverride.Text & " " & lblNotificationNumber.Text
+    testCommand = NagsterGUIMain.m_AppPath & "\Nagster.EXE """ & NagsterGUIMain.m_CurrentFile & """ EMAILOVERRIDE " & txtEmailOverride.Text & " " & NotificationNum
 
     Dim SReturnVal As Long
     SReturnVal = Shell(testCommand, SW_NORMAL, False)
