@@ -303,7 +303,6 @@ Public Class XMLNotifications
                 ' lookups find nothing.
                 ReDim ExecuteTimes(xmlnode.Count - 1)
                 For i = 0 To xmlnode.Count - 1
-                    xmlnode(i).ChildNodes.Item(0).InnerText.Trim()
                     ExecuteTimes(i).Name = xmlnode(i).ChildNodes.Item(0).InnerText.Trim()
                     ExecuteTimes(i).LastExectuteTime = xmlnode(i).ChildNodes.Item(1).InnerText.Trim()
                 Next
@@ -425,7 +424,6 @@ Public Class XMLNotifications
 
                 xmlnode = xmlDoc.GetElementsByTagName("EmailConfig")
 
-                xmlnode(0).ChildNodes.Item(0).InnerText.Trim()
                 m_EmailConfig.SMTPServer = xmlnode(0).ChildNodes.Item(0).InnerText.Trim()
                 m_EmailConfig.UseSSL = CBool(xmlnode(0).ChildNodes.Item(1).InnerText.Trim())
                 m_EmailConfig.Port = CInt(xmlnode(0).ChildNodes.Item(2).InnerText.Trim())
