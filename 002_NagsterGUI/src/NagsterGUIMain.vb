@@ -252,23 +252,21 @@ Public Class NagsterGUIMain
 
     Private Sub btnTestToHTML_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTestToHTML.Click
         Dim lParams As String
-        Dim intPID As Long = 0
 
         ' Argument order is file, then HTML, then the selected numbers.
         lParams = m_AppPath + "\NAGSTER.EXE " & """" & m_CurrentFile & """" & " HTML " & lblSelectedNotifications.Text
 
-        intPID = Shell(lParams, AppWinStyle.NormalFocus, False)
+        Shell(lParams, AppWinStyle.NormalFocus, False)
     End Sub
 
     Private Sub btnTestToTestEmail_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTestToTestEmail.Click
         Dim lParams As String
-        Dim intPID As Long = 0
 
         ' Argument order is file, then EMAILOVERRIDE, then the override address, then the selected
         ' numbers.
         lParams = m_AppPath + "\Nagster.EXE " & """" & m_CurrentFile & """" & " EMAILOVERRIDE " & txtEmailOverride.Text & " " & lblSelectedNotifications.Text
 
-        intPID = Shell(lParams, AppWinStyle.NormalFocus, False)
+        Shell(lParams, AppWinStyle.NormalFocus, False)
     End Sub
 
     Private Sub txtEmailOverride_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtEmailOverride.TextChanged
@@ -462,7 +460,6 @@ Public Class NagsterGUIMain
     Private Sub btnExecuteNotification_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnExecuteNotification.Click
         Dim Result As DialogResult
         Dim lParams As String
-        Dim intPID As Long = 0
 
         Result = MessageBox.Show("This action will send live emails for this notification.  Are you sure you want to send actual emails?", "Confirmation", MessageBoxButtons.OKCancel, MessageBoxIcon.Question)
 
@@ -472,7 +469,7 @@ Public Class NagsterGUIMain
             ' above is the only guard.
             lParams = m_AppPath + "\NAGSTER.EXE """ & m_CurrentFile & """  " & lblSelectedNotifications.Text
             'Actual Mode
-            intPID = Shell(lParams, AppWinStyle.NormalFocus, False)
+            Shell(lParams, AppWinStyle.NormalFocus, False)
 
 
         ElseIf Result = Windows.Forms.DialogResult.Cancel Then

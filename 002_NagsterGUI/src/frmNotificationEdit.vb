@@ -119,13 +119,11 @@ Public Class frmNotificationEdit
     SaveNotification()
 
     Dim testCommand As String
-    Const SW_NORMAL = 1
 
     testCommand = NagsterGUIMain.m_AppPath & "\NAGSTER.EXE """ & NagsterGUIMain.m_CurrentFile & """ HTML " & NotificationNum
 
-    Dim SReturnVal As Long
     ' With Wait set to False, the test process starts and this handler returns at once.
-    SReturnVal = Shell(testCommand, SW_NORMAL, False)
+    Shell(testCommand, AppWinStyle.NormalFocus, False)
 
   End Sub
 
@@ -139,12 +137,10 @@ Public Class frmNotificationEdit
     End If
     SaveNotification()
     Dim testCommand As String
-    Const SW_NORMAL = 1
 
     testCommand = NagsterGUIMain.m_AppPath & "\Nagster.EXE """ & NagsterGUIMain.m_CurrentFile & """ EMAILOVERRIDE " & txtEmailOverride.Text & " " & NotificationNum
 
-    Dim SReturnVal As Long
-    SReturnVal = Shell(testCommand, SW_NORMAL, False)
+    Shell(testCommand, AppWinStyle.NormalFocus, False)
 
   End Sub
 
