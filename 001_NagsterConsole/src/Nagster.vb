@@ -149,7 +149,7 @@ Public Class Nagster
         Log.WriteToLog(2, "Shutting down.")
     End Sub
 
-    Public Sub ExecuteSensorCycle(ByRef pTimer As Timers.Timer, ByVal pcmdlineparams As String())
+    Public Sub ExecuteNagsterCycle(ByRef pTimer As Timers.Timer, ByVal pcmdlineparams As String())
         Dim paramater As String
         Dim CounterofProcessedNotifications As Integer = 0
         Dim CommandLineNotification As Integer
@@ -394,7 +394,7 @@ Public Class Nagster
     Public Function ColumnValidation(ByVal reader As Data.Odbc.OdbcDataReader, ByVal column As String) As Boolean
         ColumnValidation = True
         Try
-            Dim insertnewcolumn As Object = reader(column)
+            Dim value As Object = reader(column)
         Catch ex As Exception
             ColumnValidation = False
             Log.WriteToLog(2, "One of the required column names was not found: " & column)

@@ -9,7 +9,7 @@ Module NagsterConsoleMain
         Dim timer As New Timers.Timer(1000)
 
         If myNagster.setup("Console", args) Then
-            AddHandler timer.Elapsed, Sub() myNagster.ExecuteSensorCycle(timer, args)
+            AddHandler timer.Elapsed, Sub() myNagster.ExecuteNagsterCycle(timer, args)
             timer.Enabled = True
             ' The timer runs on pool threads, so this thread only keeps the process alive; it needs
             ' no standard input.

@@ -150,7 +150,7 @@ Public Class NagsterGUIMain
         ' There is one element per list column, which gives three for notifications.
         Dim lstrArrayOutput(2) As String
         Dim i As Integer
-        Dim CurrentNotification As XMLNotifications.structNotification
+        Dim CurrentNotification As XMLNotifications.StructNotification
 
         If MyXMLNotifications.LoadXMLSettings(pFile) Then 'you can specify a full path and have it load a different location otherwise it will take it form the current dir.
 
@@ -428,7 +428,7 @@ Public Class NagsterGUIMain
         OpenWithShell(lPath)
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEmailConfig.Click
+    Private Sub btnEmailConfig_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEmailConfig.Click
         frmEmailConfig.ShowDialog()
 
     End Sub
@@ -436,17 +436,17 @@ Public Class NagsterGUIMain
     Private Sub SaveAsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveAsToolStripMenuItem.Click
         Dim lFileNameWithPath As String
 
-        Dim openFileDialog1 As New SaveFileDialog()
+        Dim saveFileDialog1 As New SaveFileDialog()
 
-        openFileDialog1.InitialDirectory = m_DataPath
-        openFileDialog1.Filter = "xml files (*.xml)|*.xml;*.XML"
-        openFileDialog1.FilterIndex = 2
-        openFileDialog1.RestoreDirectory = True
+        saveFileDialog1.InitialDirectory = m_DataPath
+        saveFileDialog1.Filter = "xml files (*.xml)|*.xml;*.XML"
+        saveFileDialog1.FilterIndex = 2
+        saveFileDialog1.RestoreDirectory = True
 
-        If openFileDialog1.ShowDialog() = DialogResult.OK Then
+        If saveFileDialog1.ShowDialog() = DialogResult.OK Then
             Try
 
-                lFileNameWithPath = openFileDialog1.FileName
+                lFileNameWithPath = saveFileDialog1.FileName
 
                 Call MyXMLNotifications.WriteNotifications(lFileNameWithPath)
                 Call LoadNotifications(lFileNameWithPath)
@@ -502,17 +502,17 @@ Public Class NagsterGUIMain
     Private Sub NewToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NewToolStripMenuItem.Click
         Dim lFileNameWithPath As String
 
-        Dim openFileDialog1 As New SaveFileDialog()
+        Dim saveFileDialog1 As New SaveFileDialog()
 
-        openFileDialog1.InitialDirectory = m_DataPath
-        openFileDialog1.Filter = "xml files (*.xml)|*.xml;*.XML"
-        openFileDialog1.FilterIndex = 2
-        openFileDialog1.RestoreDirectory = True
+        saveFileDialog1.InitialDirectory = m_DataPath
+        saveFileDialog1.Filter = "xml files (*.xml)|*.xml;*.XML"
+        saveFileDialog1.FilterIndex = 2
+        saveFileDialog1.RestoreDirectory = True
 
-        If openFileDialog1.ShowDialog() = DialogResult.OK Then
+        If saveFileDialog1.ShowDialog() = DialogResult.OK Then
             Try
 
-                lFileNameWithPath = openFileDialog1.FileName
+                lFileNameWithPath = saveFileDialog1.FileName
                 ' The path becomes current before any file exists at it.
                 m_CurrentFile = lFileNameWithPath
                 lblCurrentFileName.text = "Current File: " & lFileNameWithPath

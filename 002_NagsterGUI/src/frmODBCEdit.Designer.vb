@@ -22,7 +22,7 @@ Partial Class frmODBCEdit
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Me.lblNotificationNumber = New System.Windows.Forms.Label()
+        Me.lblODBCNumber = New System.Windows.Forms.Label()
         Me.Label1 = New System.Windows.Forms.Label()
         Me.txtODBCString = New System.Windows.Forms.TextBox()
         Me.btnClose = New System.Windows.Forms.Button()
@@ -30,14 +30,14 @@ Partial Class frmODBCEdit
         Me.btnTest = New System.Windows.Forms.Button()
         Me.SuspendLayout()
         '
-        'lblNotificationNumber
+        'lblODBCNumber
         '
-        Me.lblNotificationNumber.AutoSize = True
-        Me.lblNotificationNumber.Location = New System.Drawing.Point(25, 39)
-        Me.lblNotificationNumber.Name = "lblNotificationNumber"
-        Me.lblNotificationNumber.Size = New System.Drawing.Size(77, 13)
-        Me.lblNotificationNumber.TabIndex = 5
-        Me.lblNotificationNumber.Text = "ODBC Number"
+        Me.lblODBCNumber.AutoSize = True
+        Me.lblODBCNumber.Location = New System.Drawing.Point(25, 39)
+        Me.lblODBCNumber.Name = "lblODBCNumber"
+        Me.lblODBCNumber.Size = New System.Drawing.Size(77, 13)
+        Me.lblODBCNumber.TabIndex = 5
+        Me.lblODBCNumber.Text = "ODBC Number"
         '
         'Label1
         '
@@ -90,7 +90,7 @@ Partial Class frmODBCEdit
         Me.Controls.Add(Me.btnTest)
         Me.Controls.Add(Me.btnClose)
         Me.Controls.Add(Me.btnSave)
-        Me.Controls.Add(Me.lblNotificationNumber)
+        Me.Controls.Add(Me.lblODBCNumber)
         Me.Controls.Add(Me.Label1)
         Me.Controls.Add(Me.txtODBCString)
         Me.Name = "frmODBCEdit"
@@ -99,7 +99,7 @@ Partial Class frmODBCEdit
         Me.PerformLayout()
 
     End Sub
-    Friend WithEvents lblNotificationNumber As System.Windows.Forms.Label
+    Friend WithEvents lblODBCNumber As System.Windows.Forms.Label
     Friend WithEvents Label1 As System.Windows.Forms.Label
     Friend WithEvents txtODBCString As System.Windows.Forms.TextBox
     Friend WithEvents btnClose As System.Windows.Forms.Button

@@ -8,7 +8,7 @@ Public Class frmODBCEdit
     Private m_DataDirty As Boolean
 
     Private Sub frmODBCEdit_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        lblNotificationNumber.Text = "ODBC Number: " & ODBCNum
+        lblODBCNumber.Text = "ODBC Number: " & ODBCNum
         txtODBCString.Text = ODBC
 
         ' Assigning the text box above raises TextChanged, which sets the flag, so it is cleared
