@@ -57,7 +57,7 @@ Public Class ApplicationLog
                     ' The time is stamped before sending, so a failed send still starts the quiet
                     ' period.
                     LastEmailSendTime = Now
-                    MailHelper.SendMailMessage("alerts@mailer.example", My.Settings.EmailAddressToSendErrTo, "", "", Now.Date & ": " & Environment.MachineName.ToString & " " & AppDomain.CurrentDomain.FriendlyName.ToString & " - Level 1 error message", Now.ToLongTimeString & " " & stringtowrite)
+                    MailHelper.SendMailMessage("alerts@mailer.example", My.Settings.EmailAddressToSendErrTo, "", "", Now.Date & ": " & Environment.MachineName & " " & AppDomain.CurrentDomain.FriendlyName & " - Level 1 error message", Now.ToLongTimeString & " " & stringtowrite)
 
                 End If
 

@@ -44,8 +44,6 @@ Public Class MailHelper
         smtp.EnableSsl = m_EmailUseSSL
         smtp.Port = m_EmailPort
 
-        smtp.UseDefaultCredentials = False
-
         Dim SMTPUserInfo As New System.Net.NetworkCredential(m_EmailUserID, m_EmailPassword)
 
         smtp.UseDefaultCredentials = False

@@ -421,9 +421,7 @@ Public Class Nagster
     End Sub
 
     Function notags(ByRef pString As String) As String
-        Dim tempstring As String
-        tempstring = pString.Replace("<", "&lt;")
-        notags = tempstring.Replace(">", "&gt;")
+        notags = pString.Replace("<", "&lt;").Replace(">", "&gt;")
     End Function
 
     Public Sub FindAnAvailableHTMLFile(ByRef pHTMLFile As String)
