@@ -1,11 +1,11 @@
 ''' <summary>
-''' The console jobs C1–C7, each through Nagster.exe started as a child process against the sample
+''' The console jobs, each through Nagster.exe started as a child process against the sample
 ''' database and the local SMTP server, every run an evaluation run.
 ''' </summary>
 Public Class ConsoleJobTests
 
     <Fact>
-    Public Sub C1ScheduledRunMailsEachRecipientOnceAndRecordsTheRun()
+    Public Sub ScheduledRunMailsEachRecipientOnceAndRecordsTheRun()
         Dim home As String = DataHome(), subject As String = Marker()
         Dim file As String = NotificationsFile(home, False, Notification("Overdue " & subject, TaskSql(subject), True))
 
@@ -27,7 +27,7 @@ Public Class ConsoleJobTests
     End Sub
 
     <Fact>
-    Public Sub C2CommandLineRunsTheNotificationAtOnceAndEnds()
+    Public Sub CommandLineRunsTheNotificationAtOnceAndEnds()
         Dim home As String = DataHome(), subject As String = Marker()
         Dim file As String = NotificationsFile(home, False, Notification(subject, TaskSql(subject), True, "23:59:59"))
 
@@ -38,7 +38,7 @@ Public Class ConsoleJobTests
     End Sub
 
     <Fact>
-    Public Sub C3HtmlPreviewWritesOneEmailPerRunOfRecipientsAndSendsNothing()
+    Public Sub HtmlPreviewWritesOneEmailPerRunOfRecipientsAndSendsNothing()
         Dim home As String = DataHome(), subject As String = Marker()
         Dim sql As String = "SELECT 'nagster@localhost' AS ""From"", t AS Email_To, 'cc@localhost' AS Email_CC, '" & subject & "' AS Subject, 'Rows:' AS Body, 'Sig' AS Signature, n AS ""N"" " &
             "FROM (VALUES ('a@localhost', 1), ('a@localhost', 2), ('b@localhost', 3), ('a@localhost', 4)) v(t, n) ORDER BY n"
@@ -58,7 +58,7 @@ Public Class ConsoleJobTests
     End Sub
 
     <Fact>
-    Public Sub C4TestModeSendsOnlyToTheOverrideAddress()
+    Public Sub TestModeSendsOnlyToTheOverrideAddress()
         Dim home As String = DataHome(), subject As String = Marker()
         Dim file As String = NotificationsFile(home, False, Notification(subject, TaskSql(subject), True, "23:59:59"))
         RunNagster(home, """" & file & """ EMAILOVERRIDE someone@localhost")
@@ -76,7 +76,7 @@ Public Class ConsoleJobTests
     End Sub
 
     <Fact>
-    Public Sub C5MissingColumnsNoRowsAndDisabledNotificationsSendNothing()
+    Public Sub MissingColumnsNoRowsAndDisabledNotificationsSendNothing()
         Dim home As String = DataHome(), subject As String = Marker()
         Dim file As String = NotificationsFile(home, False, Notification("Missing", "SELECT 'nagster@localhost' AS ""From"", 'a@localhost' AS Email_To, '" & subject & "' AS Subject, 'b' AS Body", True))
         Dim output As String = RunNagster(home, """" & file & """")
@@ -92,7 +92,7 @@ Public Class ConsoleJobTests
     End Sub
 
     <Fact>
-    Public Sub C6LogReachesConsoleAndFileAndALevelOneErrorIsMailed()
+    Public Sub LogReachesConsoleAndFileAndALevelOneErrorIsMailed()
         Dim home As String = DataHome(), alert As String = Marker()
         ' A copy of the program whose settings mail level-1 errors.
         Dim programFolder As String = TestFolder()
@@ -117,7 +117,7 @@ Public Class ConsoleJobTests
     End Sub
 
     <Fact>
-    Public Sub C7AWrongKeyInTheLicenceFileGivesTheEvaluation()
+    Public Sub AWrongKeyInTheLicenceFileGivesTheEvaluation()
         Dim home As String = DataHome()
         IO.File.WriteAllLines(Path.Combine(home, "Nagster", "Nagster.lic"), {"Jane Doe", "12345", "0123-4567-89AB-CDEF-GHJK-LMNP-RSTV"})
         Dim file As String = NotificationsFile(home, False, Notification("Off", "SELECT 1", False))

@@ -1,13 +1,13 @@
 Imports NagsterGUI
 
 ''' <summary>
-''' The GUI jobs G1–G11, each through the program's own forms as it joins them (default instances,
+''' The GUI jobs, each through the program's own forms as it joins them (default instances,
 ''' NagsterGUIMain first), every run an evaluation run.
 ''' </summary>
 Public Class GuiJobTests
 
     <Fact>
-    Public Sub G1LicenceDialogRefusesAWrongKeyAndContinuesAsEvaluation()
+    Public Sub LicenceDialogRefusesAWrongKeyAndContinuesAsEvaluation()
         OnGuiThread(Sub()
                         Dim licenceText As String = ""
                         Dim registerEnabledBeforeAccept As Boolean = True
@@ -36,7 +36,7 @@ Public Class GuiJobTests
     End Sub
 
     <Fact>
-    Public Sub G2OpensTheSamplesThenAChosenFileCutToTwoRowsAndABrokenFileInNotepad()
+    Public Sub OpensTheSamplesThenAChosenFileCutToTwoRowsAndABrokenFileInNotepad()
         OnGuiThread(Sub()
                         Dim main As NagsterGUIMain = StartMain()
                         Assert.Equal("Current File: " & main.m_DataPath & "\NagsterNotificationSamples.XML", main.lblCurrentFileName.Text)
@@ -71,7 +71,7 @@ Public Class GuiJobTests
     End Sub
 
     <Fact>
-    Public Sub G3OdbcStringsAreAddedTestedEditedAndDeletedInTheFile()
+    Public Sub OdbcStringsAreAddedTestedEditedAndDeletedInTheFile()
         OnGuiThread(Sub()
                         Dim file As String = GuiFile(Notification("n", "SELECT 1", True))
                         Dim main As NagsterGUIMain = StartMain()
@@ -117,7 +117,7 @@ Public Class GuiJobTests
     End Sub
 
     <Fact>
-    Public Sub G4NotificationsAreAddedEditedAndDeletedInTheFile()
+    Public Sub NotificationsAreAddedEditedAndDeletedInTheFile()
         OnGuiThread(Sub()
                         Dim file As String = GuiFile(Notification("First", "SELECT 1", True))
                         Dim main As NagsterGUIMain = StartMain()
@@ -170,7 +170,7 @@ Public Class GuiJobTests
     End Sub
 
     <Fact>
-    Public Sub G5RunSqlShowsTheRowsTimeAndCountAndNamesAMissingColumn()
+    Public Sub RunSqlShowsTheRowsTimeAndCountAndNamesAMissingColumn()
         OnGuiThread(Sub()
                         Dim main As NagsterGUIMain = StartMain()
                         main.LoadNotifications(GuiFile(Notification("Overdue", TaskSql("s"), True)))
@@ -203,7 +203,7 @@ Public Class GuiJobTests
     End Sub
 
     <Fact>
-    Public Sub G6FormatSqlLaysOutTheQueryInBothWindows()
+    Public Sub FormatSqlLaysOutTheQueryInBothWindows()
         OnGuiThread(Sub()
                         Const oneLine As String = "select task, due_date from tasks where status = 'open' order by due_date"
                         Dim formatted As String = String.Join(vbLf, "SELECT task,", "    due_date", "FROM tasks", "WHERE status = 'open'", "ORDER BY due_date")
@@ -236,7 +236,7 @@ Public Class GuiJobTests
     End Sub
 
     <Fact>
-    Public Sub G7EmailConfigurationShowsHelpAndValuesAndSavesThem()
+    Public Sub EmailConfigurationShowsHelpAndValuesAndSavesThem()
         OnGuiThread(Sub()
                         Dim config As String = Path.Combine(DataFolder, "NagsterEmailConfig.xml")
                         Dim before As String = IO.File.ReadAllText(config)
@@ -267,7 +267,7 @@ Public Class GuiJobTests
     End Sub
 
     <Fact>
-    Public Sub G8TestAndExecuteStartNagsterWithTheSelectedNotifications()
+    Public Sub TestAndExecuteStartNagsterWithTheSelectedNotifications()
         OnGuiThread(Sub()
                         Dim subject As String = Marker()
                         Dim file As String = GuiFile(Notification(subject, TaskSql(subject), True, "23:59:59"))
@@ -308,7 +308,7 @@ Public Class GuiJobTests
     End Sub
 
     <Fact>
-    Public Sub G9NewFileIsWrittenOnTheFirstSaveAndSaveAsWritesACopy()
+    Public Sub NewFileIsWrittenOnTheFirstSaveAndSaveAsWritesACopy()
         OnGuiThread(Sub()
                         Dim folder As String = TestFolder()
                         Dim created As String = Path.Combine(folder, "new.XML"), copy As String = Path.Combine(folder, "copy.XML")
@@ -339,7 +339,7 @@ Public Class GuiJobTests
     End Sub
 
     <Fact>
-    Public Sub G10OpenLogFileShowsTheLogInNotepad()
+    Public Sub OpenLogFileShowsTheLogInNotepad()
         OnGuiThread(Sub()
                         IO.File.AppendAllText(Path.Combine(DataFolder, "Nagster.log"), "")
                         Dim main As NagsterGUIMain = StartMain()
@@ -350,7 +350,7 @@ Public Class GuiJobTests
     End Sub
 
     <Fact>
-    Public Sub G11HelpMenuOpensBothHelpFilesTheMailLinksAndAbout()
+    Public Sub HelpMenuOpensBothHelpFilesTheMailLinksAndAbout()
         OnGuiThread(Sub()
                         Dim main As NagsterGUIMain = StartMain()
                         main.NagsterHelpToolStripMenuItem.PerformClick()
